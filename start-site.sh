@@ -13,4 +13,4 @@ fastcgi-mono-server4 /applications=/:"$site"/ /socket=unix /filename="$tmp/fastc
 mono=$!
 nginx -c "$tmp/nginx.conf" -e "$tmp/error.log" &
 nginx=$!
-wait
+wait -n
