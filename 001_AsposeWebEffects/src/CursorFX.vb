@@ -392,14 +392,13 @@ Public Class CursorFX
         Dim fSpeed As Double = nSpeed / 10 * nReverse
         Dim sJava As String
 
-        ' sMsgText, sFont and the color are spliced into single-quoted JavaScript literals as they
-        ' are. A single quote, backslash or line break in them ends the literal.
-        sJava += "var msg='" & sMsgText & "';"
-        sJava += "var font='" & sFont & "';"
+        sJava += "var msg='" & HttpUtility.JavaScriptStringEncode(sMsgText) & "';"
+        sJava += "var font='" & HttpUtility.JavaScriptStringEncode(sFont) & "';"
         sJava += "var size=" & nFontSize & ";"
         sJava += "var color='" & ColorTranslator.ToHtml(cColor) & "';"
-        sJava += "var speed=" & fDrag & ";"
-        sJava += "var rotation=" & fSpeed & ";"
+        ' Script numbers take a decimal point, whatever the server's culture.
+        sJava += "var speed=" & fDrag.ToString(System.Globalization.CultureInfo.InvariantCulture) & ";"
+        sJava += "var rotation=" & fSpeed.ToString(System.Globalization.CultureInfo.InvariantCulture) & ";"
         sJava += "var ns=(document.layers);"
         sJava += "var ie=(document.all);"
         sJava += "var msg=msg.split('');"
@@ -486,8 +485,8 @@ Public Class CursorFX
         Dim sJava As String
 
         sJava += "if (document.all) {"
-        sJava += "	var yourMsgText = """ & sMsgText & """;"
-        sJava += "	var MsgTextFont = """ & sFont & """;"
+        sJava += "	var yourMsgText = """ & HttpUtility.JavaScriptStringEncode(sMsgText) & """;"
+        sJava += "	var MsgTextFont = """ & HttpUtility.JavaScriptStringEncode(sFont) & """;"
         sJava += "	var MsgTextColor = """ & ColorTranslator.ToHtml(cColor) & """;"
         sJava += "	var MsgTextSize = """ & nFontSize & """;"
         sJava += "	var yourMsgText = yourMsgText.split('');"
@@ -552,12 +551,14 @@ Public Class CursorFX
         ' nSeconds - text shows will be stopped after nSeconds
         ' for never ending follow-text use nSeconds=0
         Dim sJava As String
-        sJava += "var jsMsg777 = '" & sMsgText & "';"
+        ' The text is written into the page as markup, so it is encoded for HTML and then for the
+        ' script literal.
+        sJava += "var jsMsg777 = '" & HttpUtility.JavaScriptStringEncode(HttpUtility.HtmlEncode(sMsgText)) & "';"
         sJava += "var jsMsgColor777 = '" & ColorTranslator.ToHtml(cColor) & "';"
         ' Any nonzero value hides the trail and stops its timer after that many seconds.
         sJava += "var jsDis777 = " & nSecondsOnScreen & ";"
         sJava += "var jsSize777 = " & nFontSize & ";"
-        sJava += "var jsFont777 = '" & sFont & "';"
+        sJava += "var jsFont777 = '" & HttpUtility.JavaScriptStringEncode(sFont) & "';"
         ' amount must stay 5, because the positioning code addresses exactly five copies, A to E.
         sJava += "var amount=5,ypos=0,xpos=0,Ay=0,Ax=0,By=0,Bx=0,Cy=0,Cx=0,Dy=0,Dx=0,Ey=0,Ex=0;"
         sJava += "if (document.layers){"

@@ -16,7 +16,10 @@ Public Class SiteFixture
 		Dim nPort As Integer = CType(oListener.LocalEndpoint, IPEndPoint).Port
 		oListener.Stop()
 
-		oSite = Process.Start(New ProcessStartInfo("bash", "start-site.sh 002_WebEffects/src " & nPort) With {.WorkingDirectory = sRoot})
+		Dim oStart As New ProcessStartInfo("bash", "start-site.sh 002_WebEffects/src " & nPort) With {.WorkingDirectory = sRoot}
+		' The server runs under a culture that writes numbers with a decimal comma.
+		oStart.Environment("LANG") = "de_DE.UTF-8"
+		oSite = Process.Start(oStart)
 		oClient = New HttpClient(New HttpClientHandler With {.AllowAutoRedirect = False}) With {.BaseAddress = New Uri("http://127.0.0.1:" & nPort & "/")}
 
 		' Mono compiles the pages on the first request, which takes a while.
