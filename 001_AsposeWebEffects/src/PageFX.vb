@@ -220,12 +220,12 @@ Public Class PageFX
         sJava = sJava & "function jsMove777(name, sLeft, sTop) {"
         sJava = sJava & " if (ns) {document.layers[name].top=sTop;document.layers[name].left=sLeft;}"
         sJava = sJava & " if (ie) {document.all[name].style.top=sTop;document.all[name].style.left=sLeft;}"
-        sJava = sJava & " if (ns6) {document.getElementById(name).style.top=sTop;document.getElementById(name).style.left=sLeft;}"
+        sJava = sJava & " if (ns6) {document.getElementById(name).style.top=sTop+'px';document.getElementById(name).style.left=sLeft+'px';}"
         sJava = sJava & "}"
         sJava = sJava & "function jsSlide777(name, sWdh, sHgt) {"
         sJava = sJava & " if (ns){document.layers[name].clip.width=sWdh; document.layers[name].clip.height=sHgt;}"
         sJava = sJava & " if (ie){document.all[name].style.width=sWdh; document.all[name].style.height=sHgt;}"
-        sJava = sJava & " if (ns6){document.getElementById(name).style.width=sWdh; document.getElementById(name).style.height=sHgt;}"
+        sJava = sJava & " if (ns6){document.getElementById(name).style.width=sWdh+'px'; document.getElementById(name).style.height=sHgt+'px';}"
         sJava = sJava & "}"
         sJava = sJava & "function jsPos777(){"
         sJava = sJava & " hei_scr=(ie)?window.document.body.clientHeight:window.innerHeight;"
@@ -288,7 +288,7 @@ Public Class PageFX
         ' Frames run every 14 ms until the page is left, because the interval is never cleared.
         sJava = sJava & "starSpeed=setInterval('jsGo777()',14);"
 
-        PageFX.WriteJava(pgSender, sJava, "PageFX777")
+        PageFX.WriteJava(pgSender, sJava, "PageStarField777")
 
     End Sub
 
@@ -325,16 +325,15 @@ Public Class PageFX
         sJava = sJava & "document.write('<div style=""position:absolute;top:0px;left:0px"">');"
         sJava = sJava & "document.write('<div style=""position:relative"">');"
         sJava = sJava & "for (i = 0; i < SmallStars; i++) {"
-        ' Every small star shares the id "si" (and large ones "li"), so that si[i] and li[i] below
-        ' can index them as a collection.
-        sJava = sJava & "document.write('<div id=""si"" style=""position:absolute;top:0;left:0;width:1px;height:1px;background:" & System.Drawing.ColorTranslator.ToHtml(cColor) & ";font-size:1px""></div>');"
+        ' Small stars get the ids si0, si1 and so on, and large ones li0, li1 and so on.
+        sJava = sJava & "document.write('<div id=""si'+i+'"" style=""position:absolute;top:0;left:0;width:1px;height:1px;background:" & System.Drawing.ColorTranslator.ToHtml(cColor) & ";font-size:1px""></div>');"
         sJava = sJava & "}"
         sJava = sJava & "document.write('</div>');"
         sJava = sJava & "document.write('</div>');"
         sJava = sJava & "document.write('<div style=""position:absolute;top:0px;left:0px"">');"
         sJava = sJava & "document.write('<div style=""position:relative"">');"
         sJava = sJava & "for (i = 0; i < LargeStars; i++) {"
-        sJava = sJava & "document.write('<div id=""li"" style=""position:absolute;top:0;left:0;width:2px;height:2px;background:" & System.Drawing.ColorTranslator.ToHtml(cColor) & ";font-size:2px""></div>');"
+        sJava = sJava & "document.write('<div id=""li'+i+'"" style=""position:absolute;top:0;left:0;width:2px;height:2px;background:" & System.Drawing.ColorTranslator.ToHtml(cColor) & ";font-size:2px""></div>');"
         sJava = sJava & "}"
         sJava = sJava & "document.write('</div>');"
         sJava = sJava & "document.write('</div>');"
@@ -374,8 +373,8 @@ Public Class PageFX
         sJava = sJava & "document.layers['ln'+i].top = LargeYpos[i] + hscrll;"
         sJava = sJava & "}"
         sJava = sJava & "else {"
-        sJava = sJava & "li[i].style.pixelLeft = LargeXpos[i];"
-        sJava = sJava & "li[i].style.pixelTop = LargeYpos[i] + hscrll;"
+        sJava = sJava & "document.getElementById('li'+i).style.pixelLeft = LargeXpos[i];"
+        sJava = sJava & "document.getElementById('li'+i).style.pixelTop = LargeYpos[i] + hscrll;"
         sJava = sJava & "   }"
         sJava = sJava & "}"
         sJava = sJava & "for (i = 0; i < SmallStars; i++) {"
@@ -390,14 +389,14 @@ Public Class PageFX
         sJava = sJava & "document.layers['sn'+i].top = SmallYpos[i]+hscrll;"
         sJava = sJava & "}"
         sJava = sJava & "else {"
-        sJava = sJava & "si[i].style.pixelLeft = SmallXpos[i];"
-        sJava = sJava & "si[i].style.pixelTop = SmallYpos[i]+hscrll;"
+        sJava = sJava & "document.getElementById('si'+i).style.pixelLeft = SmallXpos[i];"
+        sJava = sJava & "document.getElementById('si'+i).style.pixelTop = SmallYpos[i]+hscrll;"
         sJava = sJava & "   } "
         sJava = sJava & "}"
         sJava = sJava & "setTimeout('jsStarFly777()', 10);"
         sJava = sJava & "}"
 
-        PageFX.WriteJava(pgSender, sJava, "PageFX777")
+        PageFX.WriteJava(pgSender, sJava, "PageStarSlide777")
 
     End Sub
 
@@ -408,8 +407,7 @@ Public Class PageFX
                                  Optional ByVal sBlockName As String = "CommonJava")
 
         ' A script that is still Nothing or empty registers no block. RegisterStartupScript keeps
-        ' only the first block per key on a page. Snow, StarField and StarsSlideRight all use
-        ' "PageFX777", so only the first of them called on a page gets output.
+        ' only the first block per key on a page, so each effect has its own key.
         If Len(sJava) > 0 Then
             Dim sMsg As New StringBuilder
             sMsg.Append("<script language='javascript'>")

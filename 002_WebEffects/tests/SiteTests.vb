@@ -52,7 +52,7 @@ Public Class SiteTests
 	<InlineData("Set Background Color (can be any color)", "document.bgColor = 'Orange';")>
 	<InlineData("Snow", "document.bgColor = 'MidnightBlue';", "var num = 98;var timer = 10;", "dx = fall[i] * Math.cos(currStep[i]);", "background-color:AntiqueWhite")>
 	<InlineData("Snow (Like Rain)", "document.bgColor = 'White';", "var num = 49;var timer = 14;", "dx = fall[i] * 1;", "background-color:Blue")>
-	<InlineData("Star Field", "document.bgColor = 'Black';", "numb_s=49;speed_s=3;")>
+	<InlineData("Star Field", "document.bgColor = 'Black';", "numb_s=49;speed_s=3;", "style.top=sTop+'px';")>
 	<InlineData("Star Slide", "document.bgColor = 'Black';", "SmallStars = 35;LargeStars = 14;")>
 	Public Sub PageDemoItemGivesItsBackgroundAndEffect(ByVal sItem As String, ByVal ParamArray asScripts As String())
 		Dim sHtml As String = Site.Html(Site.Choose("PageDemo.aspx", "optPD1", sItem))
