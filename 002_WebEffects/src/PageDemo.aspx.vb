@@ -35,9 +35,6 @@ Public Class PageDemo
 		On Error Resume Next
 
 		Dim strTextHit As String
-		Dim clrYellow As Color
-		Dim clrBlack As Color
-		Dim clrWhite As Color
 
 		' With no item selected in optPD1, reading Text fails and is skipped. strTextHit stays
 		' Nothing, no case matches and no effect is applied.
@@ -49,39 +46,28 @@ Public Class PageDemo
 			' Each case sets the page background before starting the effect drawn on it, and the
 			' case text must match the list item text exactly.
 			Case "Blink"
-				clrYellow = Color.OldLace
-				PageFX.SetBackgroundColor(Me, clrYellow)
-				clrYellow = Color.LightYellow
-				PageFX.BlinkBackgroundColor(Me, clrYellow, 3)
+				PageFX.SetBackgroundColor(Me, Color.OldLace)
+				PageFX.BlinkBackgroundColor(Me, Color.LightYellow, 3)
 
 			Case "Set Background Color (can be any color)"
-				clrYellow = Color.Orange
-				PageFX.SetBackgroundColor(Me, clrYellow)
+				PageFX.SetBackgroundColor(Me, Color.Orange)
 
 			Case "Snow"
-				clrBlack = Color.MidnightBlue
-				PageFX.SetBackgroundColor(Me, clrBlack)
-				clrWhite = Color.AntiqueWhite
-				PageFX.Snow(Me, clrWhite, 98, 10, False)
+				PageFX.SetBackgroundColor(Me, Color.MidnightBlue)
+				PageFX.Snow(Me, Color.AntiqueWhite, 98, 10, False)
 
 
 			Case "Snow (Like Rain)"
-				clrWhite = Color.White
-				PageFX.SetBackgroundColor(Me, clrWhite)
-				clrBlack = Color.Blue
-				PageFX.Snow(Me, clrBlack, 49, 14, True)
+				PageFX.SetBackgroundColor(Me, Color.White)
+				PageFX.Snow(Me, Color.Blue, 49, 14, True)
 
 			Case "Star Field"
-				clrBlack = Color.Black
-				PageFX.SetBackgroundColor(Me, clrBlack)
-				clrWhite = Color.White
-				PageFX.StarField(Me, clrWhite, 49, 3)
+				PageFX.SetBackgroundColor(Me, Color.Black)
+				PageFX.StarField(Me, Color.White, 49, 3)
 
 			Case "Star Slide"
-				clrBlack = Color.Black
-				PageFX.SetBackgroundColor(Me, clrBlack)
-				clrWhite = Color.White
-				PageFX.StarsSlideRight(Me, clrWhite, 35, 14)
+				PageFX.SetBackgroundColor(Me, Color.Black)
+				PageFX.StarsSlideRight(Me, Color.White, 35, 14)
 
 		End Select
 

@@ -73,7 +73,7 @@ Public Class SiteTests
 
 	<Theory>
 	<InlineData("CursorDemo.aspx", "CursorCode.html", "wCursorCode", "CursorFX.CrossHairs(Me, Color.Blue, True, 3)")>
-	<InlineData("PageDemo.aspx", "PageCode.html", "wPageCode", "PageFX.Snow(Me, clrWhite, 98, 10, False)")>
+	<InlineData("PageDemo.aspx", "PageCode.html", "wPageCode", "PageFX.Snow(Me, Color.AntiqueWhite, 98, 10, False)")>
 	Public Sub CodeButtonOpensTheCodeSample(ByVal sDemo As String, ByVal sCode As String, ByVal sWindow As String, ByVal sCall As String)
 		Dim sHtml As String = Site.Html(Site.Click(sDemo, "cmdCode"))
 
