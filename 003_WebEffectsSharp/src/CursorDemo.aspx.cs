@@ -33,12 +33,12 @@ namespace WebEffectsSharp
 			Page obj = this.Page;
 			// These colours sit in locals because the effect calls take them by ref, and a ref
 			// argument must be a variable, not a static property.
-			Color strBlue = Color.Blue;
-			Color strDarkBlue = Color.DarkBlue;
-			Color strMaroon = Color.Maroon;
-			Color strOrange = Color.Orange;
-			Color strPurple = Color.Purple;
-			Color strTeal = Color.Teal;
+			Color clrBlue = Color.Blue;
+			Color clrDarkBlue = Color.DarkBlue;
+			Color clrMaroon = Color.Maroon;
+			Color clrOrange = Color.Orange;
+			Color clrPurple = Color.Purple;
+			Color clrTeal = Color.Teal;
 
 			// begin logic
 			switch (optCD1.SelectedItem.Text) 
@@ -46,31 +46,31 @@ namespace WebEffectsSharp
 				// Cases match the list item's display text exactly; an item text with no case
 				// applies no effect, so renaming an item in the markup needs the same change here.
 				case "Cross Hairs":
-					CursorFX.CrossHairs(ref obj, ref strBlue, true, 3);
+					CursorFX.CrossHairs(ref obj, ref clrBlue, true, 3);
 					break;
 				case "Rotating Arrows":
 					CursorFX.RotatingArrows(ref obj, 60, false);
 					break;
 				case "Spring Ball":
-					CursorFX.SpringBall(ref obj, ref strMaroon, "·", 48, "Times New Roman");
+					CursorFX.SpringBall(ref obj, ref clrMaroon, "·", 48, "Times New Roman");
 					break;
 				case "Spring Ball (with text)":
-					CursorFX.SpringBall(ref obj, ref strTeal, "Fabrikam", 14, null);
+					CursorFX.SpringBall(ref obj, ref clrTeal, "Fabrikam", 14, null);
 					break;
 				case "Text Circle":
-					CursorFX.TextCircle(ref obj, " www.fabrikam.example ", ref strMaroon, 2, "Verdana, Tahoma", 1, false, 3);
+					CursorFX.TextCircle(ref obj, " www.fabrikam.example ", ref clrMaroon, 2, "Verdana, Tahoma", 1, false, 3);
 					break;
 				case "Text Circle Perspective":
-					CursorFX.TextCirclePerspec(ref obj, " www.fabrikam.example ", ref strMaroon, 3, "Verdana, Tahoma");
+					CursorFX.TextCirclePerspec(ref obj, " www.fabrikam.example ", ref clrMaroon, 3, "Verdana, Tahoma");
 					break;
 				case "Text Tail":
-					CursorFX.TextTail(ref obj, "www.fabrikam.example", ref strTeal, 3, "Verdana, Tahoma", 2, 0);
+					CursorFX.TextTail(ref obj, "www.fabrikam.example", ref clrTeal, 3, "Verdana, Tahoma", 2, 0);
 					break;
 				case "Three Comets":
-					CursorFX.ThreeComets(ref obj, ref strPurple, ref strDarkBlue, ref strBlue);
+					CursorFX.ThreeComets(ref obj, ref clrPurple, ref clrDarkBlue, ref clrBlue);
 					break;
 				case "Wild Fire":
-					CursorFX.WildFire(ref obj, ref strOrange);
+					CursorFX.WildFire(ref obj, ref clrOrange);
 					break;
 			}
 

@@ -48,16 +48,13 @@ namespace WebEffectsSharp
 			// ByRef varname as System.Web.UI.Control
 			Page obj = this.Page;
 
-			// Unlike the demo pages, this colour is passed by value, so no local copy is needed
-			// for ref.
-			Color strBackColor = Color.OldLace;
 			// Held as a Control local because BlinkControl takes the control by ref.
 			Control objCtrl = lblInfo;
 
 			XLib.NoRightClick(ref obj, "This function is not allowed!");
 			// Blink only on the first request, not on postbacks from the demo buttons.
 			if(!IsPostBack)
-				XLib.BlinkControl(ref obj, ref objCtrl, strBackColor, 3);
+				XLib.BlinkControl(ref obj, ref objCtrl, Color.OldLace, 3);
 		} // end page load
 
 

@@ -33,14 +33,14 @@ namespace WebEffectsSharp
 			Page obj = this.Page;
 			// Locals are needed because the effect calls take colours by ref, and a ref argument
 			// must be a variable.
-			Color strAntiqueWhite = Color.AntiqueWhite;
-			Color strBlack = Color.Black;
-			Color strBlue = Color.Blue;
-			Color strLightYellow = Color.LightYellow;
-			Color strMidnightBlue = Color.MidnightBlue;
-			Color strOldLace = Color.OldLace;
-			Color strOrange = Color.Orange;
-			Color strWhite = Color.White;
+			Color clrAntiqueWhite = Color.AntiqueWhite;
+			Color clrBlack = Color.Black;
+			Color clrBlue = Color.Blue;
+			Color clrLightYellow = Color.LightYellow;
+			Color clrMidnightBlue = Color.MidnightBlue;
+			Color clrOldLace = Color.OldLace;
+			Color clrOrange = Color.Orange;
+			Color clrWhite = Color.White;
 
 			// begin logic
 			try 
@@ -52,27 +52,27 @@ namespace WebEffectsSharp
 					// Each case sets the background colour before its effect; an item text with no
 					// case leaves the page unchanged.
 					case "Blink":
-						PageFX.SetBackgroundColor(ref obj, ref strOldLace);
-						PageFX.BlinkBackgroundColor(ref obj, ref strLightYellow, 3);
+						PageFX.SetBackgroundColor(ref obj, ref clrOldLace);
+						PageFX.BlinkBackgroundColor(ref obj, ref clrLightYellow, 3);
 						break;
 					case "Set Background Color (can be any color)":
-						PageFX.SetBackgroundColor(ref obj, ref strOrange);
+						PageFX.SetBackgroundColor(ref obj, ref clrOrange);
 						break;
 					case "Snow":
-						PageFX.SetBackgroundColor(ref obj, ref strMidnightBlue);
-						PageFX.Snow(ref obj, ref strAntiqueWhite, 98, 10, false);
+						PageFX.SetBackgroundColor(ref obj, ref clrMidnightBlue);
+						PageFX.Snow(ref obj, ref clrAntiqueWhite, 98, 10, false);
 						break;
 					case "Snow (Like Rain)":
-						PageFX.SetBackgroundColor(ref obj, ref strWhite);
-						PageFX.Snow(ref obj, ref strBlue, 49, 14, true);
+						PageFX.SetBackgroundColor(ref obj, ref clrWhite);
+						PageFX.Snow(ref obj, ref clrBlue, 49, 14, true);
 						break;
 					case "Star Field":
-						PageFX.SetBackgroundColor(ref obj, ref strBlack);
-						PageFX.StarField(ref obj, ref strWhite, 49, 3);
+						PageFX.SetBackgroundColor(ref obj, ref clrBlack);
+						PageFX.StarField(ref obj, ref clrWhite, 49, 3);
 						break;
 					case "Star Slide":
-						PageFX.SetBackgroundColor(ref obj, ref strBlack);
-						PageFX.StarsSlideRight(ref obj, ref strWhite, 35, 14);
+						PageFX.SetBackgroundColor(ref obj, ref clrBlack);
+						PageFX.StarsSlideRight(ref obj, ref clrWhite, 35, 14);
 						break;
 				}
 			}

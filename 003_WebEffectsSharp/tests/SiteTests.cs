@@ -78,8 +78,8 @@ namespace WebEffectsSharp.Tests
 		}
 
 		[Theory]
-		[InlineData("CursorDemo.aspx", "CursorCode.html", "CursorFX.CrossHairs(ref obj, ref strBlue, true, 3);")]
-		[InlineData("PageDemo.aspx", "PageCode.html", "PageFX.Snow(ref obj, ref strAntiqueWhite, 98, 10, false);")]
+		[InlineData("CursorDemo.aspx", "CursorCode.html", "CursorFX.CrossHairs(ref obj, ref clrBlue, true, 3);")]
+		[InlineData("PageDemo.aspx", "PageCode.html", "PageFX.Snow(ref obj, ref clrAntiqueWhite, 98, 10, false);")]
 		public void CodeButtonOpensTheCodeSample(string demo, string code, string call)
 		{
 			string html = site.Html(site.Click(demo, "cmdCode"));
