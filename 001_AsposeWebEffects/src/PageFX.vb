@@ -409,13 +409,13 @@ Public Class PageFX
         ' A script that is still Nothing or empty registers no block. RegisterStartupScript keeps
         ' only the first block per key on a page, so each effect has its own key.
         If Len(sJava) > 0 Then
-            Dim sMsg As New StringBuilder
-            sMsg.Append("<script language='javascript'>")
-            sMsg.Append(sJava)
-            sMsg.Append("</script>")
+            Dim sbJav As New StringBuilder
+            sbJav.Append("<script language='javascript'>")
+            sbJav.Append(sJava)
+            sbJav.Append("</script>")
             ' Startup scripts are written near the end of the form, so the document.write calls in
             ' the effects insert their elements at that point while the page is still loading.
-            pgSender.RegisterStartupScript(sBlockName, sMsg.ToString)
+            pgSender.RegisterStartupScript(sBlockName, sbJav.ToString)
         End If
 
     End Sub
@@ -427,13 +427,13 @@ Public Class PageFX
                                          Optional ByVal sBlockName As String = "CommonJava")
 
         If Len(sJava) > 0 Then
-            Dim sMsg As New StringBuilder
-            sMsg.Append("<script language='javascript'>")
-            sMsg.Append(sJava)
-            sMsg.Append("</script>")
+            Dim sbJav As New StringBuilder
+            sbJav.Append("<script language='javascript'>")
+            sbJav.Append(sJava)
+            sbJav.Append("</script>")
             ' RegisterClientScriptBlock emits its block near the start of the form, before the
             ' page's elements. A repeated key is likewise registered only once.
-            pgSender.RegisterClientScriptBlock(sBlockName, sMsg.ToString)
+            pgSender.RegisterClientScriptBlock(sBlockName, sbJav.ToString)
         End If
 
     End Sub
